@@ -5,15 +5,21 @@
 set -euo pipefail
 cd "$(dirname "$0")/.."
 tmp=$(mktemp -d)
+pid=""
 stop() {
-    [ -f "$tmp/pid" ] && kill "$(cat "$tmp/pid")" 2>/dev/null && sleep 2
+    if [ -n "$pid" ]; then kill "$pid" 2>/dev/null || true; wait "$pid" 2>/dev/null || true; fi
     rm -rf "$tmp"
 }
 trap stop EXIT
 mariadb-install-db --no-defaults --datadir="$tmp/db" --user="$(id -un)" --auth-root-authentication-method=normal >"$tmp/install.log" 2>&1
-mariadbd --no-defaults --datadir="$tmp/db" --socket="$tmp/sock" --pid-file="$tmp/pid" --user="$(id -un)" \
+mariadbd --no-defaults --datadir="$tmp/db" --socket="$tmp/sock" --user="$(id -un)" \
     --bind-address=127.0.0.1 --port=3306 --skip-name-resolve --log-error="$tmp/err.log" &
-for i in $(seq 60); do mariadb-admin --no-defaults --socket="$tmp/sock" -uroot ping >/dev/null 2>&1 && break; sleep 1; done
+pid=$!
+for i in $(seq 60); do
+    mariadb-admin --no-defaults --socket="$tmp/sock" -uroot ping >/dev/null 2>&1 && break
+    kill -0 "$pid" 2>/dev/null || { cat "$tmp/err.log"; exit 1; }
+    sleep 1
+done
 mariadb --no-defaults --socket="$tmp/sock" -uroot <<'SQL'
 DELETE FROM mysql.global_priv WHERE User = '';
 FLUSH PRIVILEGES;
@@ -29,4 +35,5 @@ CREATE TABLE entry (id INT PRIMARY KEY);
 CREATE TABLE `odd``name` (code INT, label VARCHAR(10));
 SQL
 export MONO_IOMAP=all
-xvfb-run -a dotnet test tests "$@"
+xvfb-run -a dotnet test tests "$@" | tee "$tmp/test.log"
+sed -nE 's/.*Failed: +([0-9]+), Passed: +([0-9]+).*/\2 passed, \1 failed/p' "$tmp/test.log"
