@@ -35,5 +35,7 @@ CREATE TABLE entry (id INT PRIMARY KEY);
 CREATE TABLE `odd``name` (code INT, label VARCHAR(10));
 SQL
 export MONO_IOMAP=all
-xvfb-run -a dotnet test tests "$@" | tee "$tmp/test.log"
+rc=0
+xvfb-run -a dotnet test tests "$@" | tee "$tmp/test.log" || rc=$?
 sed -nE 's/.*Failed: +([0-9]+), Passed: +([0-9]+).*/\2 passed, \1 failed/p' "$tmp/test.log"
+exit $rc
