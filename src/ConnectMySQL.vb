@@ -11,7 +11,8 @@ Public Class ConnectMySQL
     Private m_blnShowError As Boolean = False
     Private m_strMessageTitle As String = "MySQL System Error Message"
 
-    Private m_strConnectString As String = "Port=[PRT];server=[SRV];Database=[DBN];Uid=[UID];Pwd=[PWD];"
+    Private Const m_strConnectTemplate As String = "Port=[PRT];server=[SRV];Database=[DBN];Uid=[UID];Pwd=[PWD];"
+    Private m_strConnectString As String = m_strConnectTemplate
 
     Private m_objCon As MySqlConnection
     Private m_objCmd As MySqlCommand
@@ -23,7 +24,8 @@ Public Class ConnectMySQL
 
     ''' <summary>
     ''' Prefills the dialog with the current values in the same format the split function reads,
-    ''' then rebuilds the connection string from what the dialog returns.
+    ''' then rebuilds the connection string from what the dialog returns; after ログイン it starts
+    ''' again from the template, so an earlier fill does not hide the values typed.
     ''' </summary>
     Public Sub gsub_Login(Optional blnRegistry As Boolean = False)
         Dim str As String
@@ -39,7 +41,9 @@ Public Class ConnectMySQL
         End If
 
         frmLogin.ConnectString = m_strUID & "/" & m_strPWD & "@" & m_strDBN & ":" & m_strSRV & "(" & m_strPRT & ")"
-        frmLogin.ShowDialog()
+        ' The default instance keeps the result of its last showing: clear it, so ｷｬﾝｾﾙ is not read as ログイン.
+        frmLogin.DialogResult = DialogResult.None
+        If frmLogin.ShowDialog() = DialogResult.OK Then m_strConnectString = m_strConnectTemplate
         str = m_strConnectString
         strData = ffnc_strConnectStringSplit(frmLogin.ConnectString)
 
@@ -186,6 +190,7 @@ Public Class ConnectMySQL
                     End Try
                 Catch ex As Exception
                     msub_ShowMessage(ex)
+                    m_objCon.Close()
                     'return value is False
                 End Try
             Catch ex As Exception
@@ -234,6 +239,8 @@ Public Class ConnectMySQL
             m_objCmd.Connection.Close()
             m_objCon.Close()
         Catch ex As Exception
+            msub_ShowMessage(ex)
+            If m_objCon IsNot Nothing Then m_objCon.Close()
             'return value is False
         End Try
     End Function

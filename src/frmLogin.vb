@@ -36,7 +36,7 @@ Public Class frmLogin
 	End Property
 
 	Private Sub cmdLogin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdLogin.Click
-		Dim cmdReg As New edtRegistryD, strErr As String = ""
+		Dim cmdReg As New edtRegistryD, strErr As String = "", strPrevious As String = m_strConnectString
 		' Builds "user/password@database:server(port)", e.g. "sa/pw@sales:db1(3306)".
 		m_strConnectString = ""
 		If Me.txtUID.Text.Trim.Length > 0 Then
@@ -69,8 +69,10 @@ Public Class frmLogin
 			cmdReg.gfnc_blnSetRegistry("ConnectMySQL", "DBN", Me.txtDBN.Text.Trim, False)
 			cmdReg.gfnc_blnSetRegistry("ConnectMySQL", "SRV", Me.txtSRV.Text.Trim, False)
 			cmdReg.gfnc_blnSetRegistry("ConnectMySQL", "PRT", Me.txtPRT.Text.Trim, False)
-			Me.Close()
+			Me.DialogResult = DialogResult.OK
 		Else
+			' A failed login keeps the string that the dialog was given, so ｷｬﾝｾﾙ returns it unchanged.
+			m_strConnectString = strPrevious
 			' Mid from position 3 drops the leading ", " of the first missing-field name.
 			MsgBox(Mid(strErr, 3) & " が入力されていません" & vbCrLf & "正しく入力してください", MsgBoxStyle.Critical, Me.Text)
 		End If

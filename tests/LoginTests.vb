@@ -49,6 +49,40 @@ Public Class LoginTests
     End Sub
 
     <Fact>
+    Public Sub Login_CancelKeepsThePreviousValues_AndASecondLoginReplacesThem()
+        Dim objCon As New ConnectMySQL()
+        objCon.UID = UID
+        objCon.PWD = PWD
+        objCon.DBN = DBN
+        objCon.SRV = SRV
+        Dim intStep As Integer = 0
+        Dim lstMessage As List(Of String) = gfnc_Drive(
+            Sub() objCon.gsub_Login(),
+            Sub(f)
+                intStep += 1
+                If intStep = 1 Then
+                    msub_Fill(f, "", "3306")
+                    gsub_Click(f, "cmdLogin")
+                Else
+                    gsub_Click(f, "cmdCancel")
+                End If
+            End Sub)
+        Assert.Equal(1, lstMessage.Count)
+        Assert.NotNull(objCon.gfnc_getDataTable("SELECT * FROM item"))
+
+        gfnc_Drive(
+            Sub() objCon.gsub_Login(),
+            Sub(f)
+                msub_Fill(f, PWD, "3306")
+                gfnc_Box(f, "txtDBN").Text = "zvempty"
+                gsub_Click(f, "cmdLogin")
+            End Sub)
+        Assert.Equal("zvempty", objCon.gfnc_getDataTable("SELECT DATABASE()").Rows(0)(0))
+        gfnc_Drive(Sub() objCon.gsub_Login(), Sub(f) gsub_Click(f, "cmdCancel"))
+        Assert.Equal("zvempty", objCon.gfnc_getDataTable("SELECT DATABASE()").Rows(0)(0))
+    End Sub
+
+    <Fact>
     Public Sub LoginFromRegistry_PrefillsTheLastLogin_WithoutThePassword()
         Dim objCon As New ConnectMySQL()
         gfnc_Drive(
