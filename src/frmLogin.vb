@@ -4,7 +4,7 @@ Imports System.Windows.Forms
 Public Class frmLogin
 
 	Private Sub frmLogin_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-		Dim card As New ConnectMySQL(False)
+		Dim wConnectMySQL As New ConnectMySQL(False)
 		Select Case m_strConnectString
 			' These markers mean no usable saved connection, so every field is cleared.
 			Case "接続エラー", "未設定"
@@ -15,7 +15,7 @@ Public Class frmLogin
 				Me.txtPRT.Text = ""
 			Case Else
 				' Element 1 is skipped so the password is never pre-filled.
-				Dim astr() As String = card.ffnc_strConnectStringSplit(m_strConnectString)
+				Dim astr() As String = wConnectMySQL.ffnc_strConnectStringSplit(m_strConnectString)
 				Me.txtUID.Text = astr(0)
 				Me.txtPWD.Text = ""
 				Me.txtDBN.Text = astr(2)
@@ -36,7 +36,7 @@ Public Class frmLogin
 	End Property
 
 	Private Sub cmdLogin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdLogin.Click
-		Dim cmdReg As New edtRegistryD, strErr As String = "", strPrevious As String = m_strConnectString
+		Dim wRegistry As New edtRegistryD, strErr As String = "", strPrevious As String = m_strConnectString
 		' Builds "user/password@database:server(port)", e.g. "sa/pw@sales:db1(3306)".
 		m_strConnectString = ""
 		If Me.txtUID.Text.Trim.Length > 0 Then
@@ -65,10 +65,10 @@ Public Class frmLogin
 		m_strConnectString += "(" & Me.txtPRT.Text.Trim & ")"
 		' The password is never written to the registry.
 		If strErr.Trim.Length = 0 Then
-			cmdReg.gfnc_blnSetRegistry("ConnectMySQL", "UID", Me.txtUID.Text.Trim, False)
-			cmdReg.gfnc_blnSetRegistry("ConnectMySQL", "DBN", Me.txtDBN.Text.Trim, False)
-			cmdReg.gfnc_blnSetRegistry("ConnectMySQL", "SRV", Me.txtSRV.Text.Trim, False)
-			cmdReg.gfnc_blnSetRegistry("ConnectMySQL", "PRT", Me.txtPRT.Text.Trim, False)
+			wRegistry.gfnc_blnSetRegistry("ConnectMySQL", "UID", Me.txtUID.Text.Trim, False)
+			wRegistry.gfnc_blnSetRegistry("ConnectMySQL", "DBN", Me.txtDBN.Text.Trim, False)
+			wRegistry.gfnc_blnSetRegistry("ConnectMySQL", "SRV", Me.txtSRV.Text.Trim, False)
+			wRegistry.gfnc_blnSetRegistry("ConnectMySQL", "PRT", Me.txtPRT.Text.Trim, False)
 			Me.DialogResult = DialogResult.OK
 		Else
 			' A failed login keeps the string that the dialog was given, so ｷｬﾝｾﾙ returns it unchanged.
