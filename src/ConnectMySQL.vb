@@ -208,11 +208,10 @@ Public Class ConnectMySQL
     ''' count; on failure it falls through and returns False.
     ''' </summary>
     Public Function gfnc_blnExecute(ByVal strSQL As String) As Boolean
-        Dim intResult As Integer
         Try
             m_objCmd.CommandText = strSQL
             Try
-                intResult = m_objCmd.ExecuteNonQuery()
+                m_objCmd.ExecuteNonQuery()
                 Return True
             Catch ex As Exception
                 msub_ShowMessage(ex)
@@ -339,7 +338,6 @@ Public Class ConnectMySQL
         Dim objCmd As MySqlCommand
         Dim objCon As MySqlConnection
         Dim objDst As New DataSet
-        Dim objDtb As New DataTable
         Dim intCnt As Integer
         Dim strReturn() As String = Nothing
 
@@ -363,17 +361,14 @@ Public Class ConnectMySQL
                     End If
                 Catch ex As Exception
                     msub_ShowMessage(ex)
-                    objDtb = Nothing
                 End Try
             Catch ex As Exception
                 msub_ShowMessage(ex)
-                objDtb = Nothing
             End Try
 
             objCon.Close()
         Catch ex As Exception
             msub_ShowMessage(ex)
-            objDtb = Nothing
         End Try
 
         Return strReturn
@@ -384,7 +379,6 @@ Public Class ConnectMySQL
         Dim objCmd As MySqlCommand
         Dim objCon As MySqlConnection
         Dim objDst As New DataSet
-        Dim objDtb As New DataTable
         Dim intCnt As Integer
         Dim strReturn() As String = Nothing
 
@@ -408,17 +402,14 @@ Public Class ConnectMySQL
                     End If
                 Catch ex As Exception
                     msub_ShowMessage(ex)
-                    objDtb = Nothing
                 End Try
             Catch ex As Exception
                 msub_ShowMessage(ex)
-                objDtb = Nothing
             End Try
 
             objCon.Close()
         Catch ex As Exception
             msub_ShowMessage(ex)
-            objDtb = Nothing
         End Try
 
         Return strReturn
