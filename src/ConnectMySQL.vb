@@ -249,7 +249,7 @@ Public Class ConnectMySQL
     ''' </summary>
     Private Sub msub_ShowMessage(ByVal ex As Exception)
         If m_blnShowError = True Then
-            MsgBox(ex.Message.ToString, MsgBoxStyle.Critical, m_strMessageTitle)
+            MsgBox(ex.Message, MsgBoxStyle.Critical, m_strMessageTitle)
         End If
     End Sub
 

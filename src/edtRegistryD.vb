@@ -37,7 +37,7 @@ Namespace Global.ZenvaVex.Registry
 
         Private Sub msub_ShowMessage(ByVal ex As Exception, ByVal blnShowError As Boolean)
             If blnShowError = True Then
-                MsgBox(ex.Message.ToString, MsgBoxStyle.Critical)
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End If
         End Sub
     End Class
