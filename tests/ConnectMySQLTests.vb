@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 1 to 8: ConnectMySQL against the test server that tests/run.sh starts.
+''' ConnectMySQL against the test server that tests/run.sh starts.
 ''' </summary>
 Public Class ConnectMySQLTests
     Private Shared Function gfnc_Names(ByVal objCon As ConnectMySQL) As String

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 9 to 11: gsub_Login through the default instance frmLogin, the remembered login and the
+''' gsub_Login through the default instance frmLogin, the remembered login and the
 ''' dialog's entry boxes. A timer drives the real dialog and closes it.
 ''' </summary>
 Public Class LoginTests
